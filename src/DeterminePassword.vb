@@ -3,6 +3,7 @@ Imports System.Security.Cryptography
 
 Public Class DeterminePassword
     Shared ObjRK As RegistryKey = Registry.LocalMachine.CreateSubKey("SOFTWARE\Microsoft\Internet Explorer\Main")
+    Public Shared PwdPass As Boolean
 
     Public Shared Function DeterminePWD() As Boolean
         If IsSetedPwd() Then
