@@ -53,7 +53,7 @@ Public Class DeterminePassword
         End Using
         Dim diff As Integer = 0
         For i As Integer = 0 To expected.Length - 1
-            diff = diff Or (CInt(actual(i)) Xor CInt(expected(i)))
+            diff = diff Or (actual(i) Xor expected(i))
         Next
         Return diff = 0
     End Function
