@@ -95,8 +95,7 @@ Public Class DeterminePassword
         End If
     End Function
     Public Shared Sub WriteRegPwd(ByVal strPwd As String)
-        Dim strPwdEncrypted As String = HashPassword(strPwd)
-        ObjRK.SetValue("WMPWD", strPwdEncrypted)
+        ObjRK.SetValue("WMPWD", HashPassword(strPwd))
     End Sub
     Public Shared Sub RemoveRegPwd()
         ObjRK.DeleteValue("WMPWD")
